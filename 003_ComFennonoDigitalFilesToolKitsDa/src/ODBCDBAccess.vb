@@ -1,0 +1,71 @@
+Public Class ODBCDBAccess
+    Inherits BaseDBAccess
+    Public myConnection As Odbc.OdbcConnection
+    Public Sub New(ConnectionString As String)
+        MyBase.New(ConnectionString)
+        myConnection = New Odbc.OdbcConnection(dsn)
+    End Sub
+    Public Overrides Function [select](SqlString As String) As DataTable
+        Dim DataSadapter As New Odbc.OdbcDataAdapter(SqlString, myConnection)
+        Dim MyDataSet As New DataSet
+        Try
+            DataSadapter.Fill(MyDataSet, "datas")
+            Return MyDataSet.Tables("datas")
+        Catch ex As Odbc.OdbcException
+            Dim table As New DataTable
+
+            table.Columns.Add("Message", GetType(String))
+            table.Columns.Add("Native", GetType(Integer))
+            table.Columns.Add("Source", GetType(String))
+            table.Columns.Add("SQL", GetType(String))
+            For i As Integer = 0 To ex.Errors.Count - 1
+                table.Rows.Add(ex.Errors.Item(i).Message,
+                                ex.Errors.Item(i).NativeError,
+                                ex.Errors.Item(i).Source,
+                                ex.Errors.Item(i).SQLState)
+            Next
+            Return table
+        End Try
+    End Function
+
+    Public Overrides Function InsertDeleteUpdate(SQLString As String) As Boolean
+        Dim myCommand As New Odbc.OdbcCommand
+        myConnection.Open()
+        myCommand.Connection = myConnection
+        Dim myTrans As Odbc.OdbcTransaction
+        myTrans = myConnection.BeginTransaction
+        myCommand.Transaction = myTrans
+        Try
+            myCommand.CommandText = SQLString
+            myCommand.ExecuteNonQuery()
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            myTrans.Rollback()
+            Throw New Exception(ex.ToString)
+        Finally
+            myConnection.Close()
+        End Try
+    End Function
+    Public Overrides Function multiInsert(SQLStrings() As String) As Boolean
+        Dim myCommand As New Odbc.OdbcCommand
+        myConnection.Open()
+        myCommand.Connection = myConnection
+        Dim myTrans As Odbc.OdbcTransaction
+        myTrans = myConnection.BeginTransaction
+        myCommand.Transaction = myTrans
+        Try
+            For Each SQLString As String In SQLStrings
+                myCommand.CommandText = SQLString
+                myCommand.ExecuteNonQuery()
+            Next
+            myTrans.Commit()
+            Return True
+        Catch ex As Exception
+            myTrans.Rollback()
+            Throw New Exception(ex.ToString)
+        Finally
+            myConnection.Close()
+        End Try
+    End Function
+End Class
