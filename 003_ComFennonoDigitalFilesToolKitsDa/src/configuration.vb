@@ -7,6 +7,7 @@ Public Class configuration
         ODPNET10 = 3
         OleDB = 4
         ODBC = 5
+        ADODB = 6
     End Enum
     Public Shared 連結方式 As ConnectionType = ConnectionType.SQLClient
     Shared Sub New()
