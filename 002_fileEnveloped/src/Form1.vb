@@ -415,8 +415,8 @@ Public Class Form1
             Dim sfileName As String = arrElecEnve(i).ToString
             ' URIs are relative to strRemovePath. Example: root "D:\in\" and file
             ' "D:\in\sub\a.pdf" give "sub\a.pdf". Replace removes every occurrence of the root
-            ' text, not only the leading one.
-            Dim strSFile As String = sfileName.Replace(strRemovePath, "")
+            ' text, not only the leading one. Both are taken with "\" as the separator, as on Windows.
+            Dim strSFile As String = sfileName.Replace(Path.DirectorySeparatorChar, "\"c).Replace(strRemovePath.Replace(Path.DirectorySeparatorChar, "\"c), "")
             labelMessage1.Text = sfileName
             panelMessage.Update()
 
@@ -785,7 +785,7 @@ Public Class Form1
         Try
 
             Dim checkFile As New FileInfo(oFilePath)
-            Dim reOutputFilePath As String = oFilePath.Replace(txtEnvelopeCopyFilePath.Text + "\", "").Replace("\" + checkFile.Name, "")
+            Dim reOutputFilePath As String = oFilePath.Replace(Path.DirectorySeparatorChar, "\"c).Replace(txtEnvelopeCopyFilePath.Text.Replace(Path.DirectorySeparatorChar, "\"c) + "\", "").Replace("\" + checkFile.Name, "")
             If reOutputFilePath = checkFile.Name Then
                 reOutputFilePath = ""
             End If
@@ -793,7 +793,7 @@ Public Class Form1
             checkFile = New FileInfo(dFilePath)
             Dim tmpOutputPath As String = dFilePath.Replace("\" + checkFile.Name, "")
             Dim tmpCreateFilePath As String = ""
-            If arrfilePath.Length >= 1 Then
+            If reOutputFilePath <> "" Then
                 For i As Integer = 0 To arrfilePath.Length - 1
                     If Not Directory.Exists(tmpOutputPath + "\" + arrfilePath(i)) Then
                         Directory.CreateDirectory(tmpOutputPath + "\" + arrfilePath(i))
