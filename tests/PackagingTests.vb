@@ -63,6 +63,9 @@ Public Class PackagingTests
                        Assert.Equal({"封裝完畢"}, Click(form, "produceXML"))
                        Assert.Equal({"2", "2", "0"}, {"LblFileCount", "LblFilePassCount", "LblFilenPassCount"}.Select(Function(n) Find(Of Label)(form, n).Text))
                        Assert.Equal({"封裝完畢"}, Click(form, "produceXML"))
+                       Find(Of TextBox)(form, "txtCheckXMLPath").Text = NewFolder()
+                       Assert.Equal({"封裝完畢"}, Click(form, "produceXML"))
+                       Assert.Equal("0", Find(Of Label)(form, "LblFileCount").Text)
                    End Using
                End Sub)
         Assert.Equal({"a.txt", "sub\b.txt"}, CheckEnvelope(Path.Combine(source, "媒體封裝檔" & RocDate & "_1.xml")))
@@ -121,8 +124,10 @@ Public Class PackagingTests
         File.WriteAllText(Path.Combine(source, "notes.txt"), "not taken")
         RunSta(Sub()
                    Using form = OpenMainWindow(source)
-                       Assert.Equal({"封裝完成"}, RunCopyTab(form, source, output, logs, ""))
+                       Assert.Equal({"封裝完成"}, RunCopyTab(form, source & "\", output, logs, ""))
                        Assert.Equal("600", Find(Of TextBox)(form, "txtVolumeSize").Text)
+                       Assert.Equal({"封裝完成"}, RunCopyTab(form, NewFolder(), output, logs, ""))
+                       Assert.Equal("0", Find(Of Label)(form, "LblEnvelopeFileCount").Text)
                    End Using
                End Sub)
         Dim volume = Path.Combine(output, "001", RocDate & "001")

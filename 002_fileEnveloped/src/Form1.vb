@@ -92,10 +92,11 @@ Public Class Form1
                 Exit Sub
             End If
             pBarEnve.Visible = True
-            ' Progress runs from 1 to the file count and steps once per hashed file.
+            ' Progress runs from 1 to the file count and steps once per hashed file; with no files,
+            ' Maximum 0 pulls Minimum down to 0.
             pBarEnve.Minimum = 1
             pBarEnve.Maximum = u_arrElecEnve.Count
-            pBarEnve.Value = 1
+            pBarEnve.Value = pBarEnve.Minimum
             pBarEnve.Step = 1
 
             btnOpenCheckXMLFile.Enabled = False
@@ -628,7 +629,7 @@ Public Class Form1
             pBarEnveCopyFile.Visible = True
             pBarEnveCopyFile.Minimum = 1
             pBarEnveCopyFile.Maximum = u_arrElecEnve.Count
-            pBarEnveCopyFile.Value = 1
+            pBarEnveCopyFile.Value = pBarEnveCopyFile.Minimum
             pBarEnveCopyFile.Step = 1
             AddHandler labelMessage1.LostFocus, AddressOf labelMessage_LostFocus
 
@@ -785,7 +786,7 @@ Public Class Form1
         Try
 
             Dim checkFile As New FileInfo(oFilePath)
-            Dim reOutputFilePath As String = oFilePath.Replace(Path.DirectorySeparatorChar, "\"c).Replace(txtEnvelopeCopyFilePath.Text.Replace(Path.DirectorySeparatorChar, "\"c) + "\", "").Replace("\" + checkFile.Name, "")
+            Dim reOutputFilePath As String = oFilePath.Replace(Path.DirectorySeparatorChar, "\"c).Replace(envelopeCopyFilePath.Replace(Path.DirectorySeparatorChar, "\"c), "").Replace("\" + checkFile.Name, "")
             If reOutputFilePath = checkFile.Name Then
                 reOutputFilePath = ""
             End If
