@@ -90,7 +90,7 @@ Public Class PackagingTests
 
     <Fact>
     Sub CopyTabSplitsCopiesIntoSignedVolumes()
-        Dim source = NewFolder(), output = NewFolder(), logs = NewFolder()
+        Dim source = NewFolder(), output = NewFolder(), logs = NewFolder(), stopped = NewFolder()
         Directory.CreateDirectory(Path.Combine(source, "sub"))
         File.WriteAllBytes(Path.Combine(source, "a.bin"), New Byte(599999) {})
         File.WriteAllBytes(Path.Combine(source, "sub", "b.bin"), Enumerable.Repeat(CByte(7), 600000).ToArray())
@@ -101,8 +101,12 @@ Public Class PackagingTests
                        Assert.Equal({"3", "3", "3", "0", "0"}, {"LblEnvelopeFileCount", "LblEnvelopeCopyFileCount", "LblEnvelopeFilePassCount",
                                     "LblEnvelopeFilenPassCount", "LblEnvelopeCopyFailFileCount"}.Select(Function(n) Find(Of Label)(form, n).Text))
                        Assert.Equal({"封裝完成"}, RunCopyTab(form, source, output, logs, "1"))
+                       StopDuringNextRun(form, "bnStopEnvelopeCopyFile")
+                       Assert.Empty(RunCopyTab(form, source, stopped, logs, "1"))
+                       Assert.True(Find(Of Button)(form, "bnRunEnvelopeCopyFile").Enabled)
                    End Using
                End Sub)
+        Assert.Empty(FilesUnder(stopped))
         Assert.Equal({"001", "002"}, Directory.GetDirectories(output).Select(Function(d) Path.GetFileName(d)).OrderBy(Function(d) d).ToArray())
         Dim volumes = Directory.GetDirectories(Path.Combine(output, "001")).OrderBy(Function(d) d).ToArray()
         Assert.Equal({RocDate & "001", RocDate & "002"}, volumes.Select(Function(d) Path.GetFileName(d)))

@@ -44,6 +44,11 @@ Friend Module Ui
         Return CType(form.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>Clicks the stop button once, at the first DoEvents of the next run (its scan's first file).</summary>
+    Sub StopDuringNextRun(form As Form, stopButton As String)
+        form.BeginInvoke(New Action(Sub() Find(Of Button)(form, stopButton).PerformClick()))
+    End Sub
+
     ''' <summary>
     ''' Clicks the button; every message box the click opens is read and closed by a timer that
     ''' ticks inside the box's own loop. Returns the boxes' texts in order.

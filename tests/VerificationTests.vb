@@ -36,6 +36,10 @@ Public Class VerificationTests
                        Assert.Contains("Extra", log)
                        Assert.DoesNotContain("other.xml", log)
 
+                       StopDuringNextRun(form, "bnStopCheckCopyFile")
+                       Assert.Empty(RunVerifyTab(form, output, checkLogs))
+                       Assert.True(Find(Of Button)(form, "bnStartCheckCopyFile").Enabled)
+
                        File.AppendAllText(Path.Combine(volume, "sub", "b.txt"), " changed")
                        File.Delete(Path.Combine(volume, "a.txt"))
                        Assert.Equal({"驗證完畢"}, RunVerifyTab(form, output, checkLogs))

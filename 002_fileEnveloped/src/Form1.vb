@@ -83,6 +83,7 @@ Public Class Form1
             panelMessage.Visible = True
             u_arrElecEnve.Clear()
             failNumber = 0
+            _break = False
 
             log = New WriteLogFile(txtLog.Text, "")
             log.WriteLog("檢測資料夾為：" + txtCheckXMLPath.Text)
@@ -224,7 +225,8 @@ Public Class Form1
     ''' paths into u_arrElecEnve, skipping files whose extension is exactly ".db" (case-sensitive).
     ''' With any other pattern it treats matching files as envelopes and adds those passing
     ''' isMediaXML to _XMLFileCollection. Returns True if this folder had files, otherwise the last
-    ''' subfolder's result; a stop returns False.
+    ''' subfolder's result; a stop returns False and leaves _break set, so every level above stops too
+    ''' and the caller resets its own tab.
     ''' </summary>
     Public Function checkDirectory(path As String, strResearch As String) As Boolean
         Dim chkRes As Boolean = False
@@ -233,7 +235,6 @@ Public Class Form1
         For i As Integer = 0 To directoryList.Length - 1
             chkRes = checkDirectory(directoryList(i).FullName, strResearch)
             If _break = True Then
-                ResetEnveCheck()
                 Exit Function
             End If
         Next
@@ -265,14 +266,12 @@ Public Class Form1
                     _XMLFileCollection.Add(xmlFile)
 
                     If _break = True Then
-                        ResetCheckCopyFile()
                         Exit Function
                     End If
                 End If
             End If
             chkRes = True
             If _break = True Then
-                ResetEnveCheck()
                 Exit Function
             End If
         Next
@@ -572,6 +571,7 @@ Public Class Form1
         bnStopEnvelopeCopyFile.Enabled = False
         _break = False
         pBarEnveCopyFile.Value = pBarEnveCopyFile.Minimum
+        RemoveHandler labelMessage1.LostFocus, AddressOf labelMessage_LostFocus
 
         panelMessage.Visible = False
     End Sub
@@ -588,6 +588,7 @@ Public Class Form1
             bnEnvelopOutputPath.Enabled = False
             bnEnvelopeCopyFileLog.Enabled = False
             bnRunEnvelopeCopyFile.Enabled = False
+            bnStopEnvelopeCopyFile.Enabled = True
             _break = False
             failNumber = 0
             ' Decimal megabytes: the default 600 gives 600,000,000 bytes.
@@ -625,6 +626,10 @@ Public Class Form1
                 searchExtension = "*.warc"
             End If
             checkDirectory(envelopeCopyFilePath, searchExtension)
+            If _break = True Then
+                ResetEnvelopeCopyFile()
+                Exit Sub
+            End If
             log.WriteLog("檔案總數：" + u_arrElecEnve.Count.ToString())
             pBarEnveCopyFile.Visible = True
             pBarEnveCopyFile.Minimum = 1
@@ -934,9 +939,14 @@ Public Class Form1
             bnStopCheckCopyFile.Enabled = True
 
             _XMLFileCollection.Clear()
+            _break = False
             log.WriteLog("開始進行檔案雜湊值驗證")
             log.WriteLog("搜尋媒體封裝檔")
             checkDirectory(checkCopyFilePath, "*.xml")
+            If _break = True Then
+                ResetCheckCopyFile()
+                Exit Sub
+            End If
 
 
             log.WriteLog("媒體封裝檔數量：" & _XMLFileCollection.Count.ToString & "個")
@@ -1092,6 +1102,7 @@ Public Class Form1
         bnStopCheckCopyFile.Enabled = False
         _break = False
         pBarCheckCopy.Value = pBarCheckCopy.Minimum
+        RemoveHandler labelMessage1.LostFocus, AddressOf labelMessage_LostFocus
     End Sub
     Private Sub bnStopCheckCopyFile_Click(sender As Object, e As EventArgs) Handles bnStopCheckCopyFile.Click
         _break = True
