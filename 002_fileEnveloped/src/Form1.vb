@@ -1270,9 +1270,9 @@ Public Class Form1
         Dim data As Byte() = System.Text.Encoding.UTF8.GetBytes(argCanonicalizedXML)
         Dim signatureValue As String
 
-        ' Smart-card mode picks its own signer here: the first certificate in the personal store
-        ' whose RSA private key can be opened. It always hashes with SHA-256 whatever isSha1 says;
-        ' only the software branch follows isSha1.
+        ' Smart-card mode signs with the certificate that CheckCardCer chose and wrote into
+        ' u_strCardCert, taken again from the personal store. It always hashes with SHA-256 whatever
+        ' isSha1 says; only the software branch follows isSha1.
         If isICcert = True Then
             Try
                 Dim store As New X509Store(StoreName.My)
@@ -1281,7 +1281,7 @@ Public Class Form1
                 Dim cardSignCer As X509Certificate2 = Nothing
 
                 For Each cer In allCerts
-                    If Not cer.HasPrivateKey Then Continue For
+                    If Not cer.HasPrivateKey OrElse Convert.ToBase64String(cer.RawData) <> u_strCardCert Then Continue For
                     Dim rsaTest As RSA = Nothing
                     Try
                         rsaTest = cer.GetRSAPrivateKey()
