@@ -35,6 +35,9 @@ Public Class VerificationTests
                        Dim log = File.ReadAllText(Directory.GetFiles(checkLogs).Single())
                        Assert.Contains("Extra", log)
                        Assert.DoesNotContain("other.xml", log)
+                       Dim envelope As New Xml.XmlDocument With {.XmlResolver = Nothing}
+                       envelope.Load(Path.Combine(volume, "媒體封裝檔.xml"))
+                       Assert.True(New XmlSignatureNode(envelope.SelectSingleNode("//Signature"), New StreamProvider()).isValid)
 
                        StopDuringNextRun(form, "bnStopCheckCopyFile")
                        Assert.Empty(RunVerifyTab(form, output, checkLogs))
@@ -77,6 +80,15 @@ Public Class VerificationTests
                      checked.檢測簽章集合.Cast(Of XmlSignatureReference).Select(Function(r) r.Message))
         Assert.Equal({"changed.txt", "good.txt缺少DigestValue節點"}, checked.雜湊錯誤外部檔案集合.Cast(Of String))
         Assert.Equal({"missing.txt"}, checked.遺失外部檔案集合.Cast(Of String))
+
+        File.WriteAllText(envelope, "<媒體封裝檔><Signature><SignedInfo>" &
+            $"<Reference URI='good.txt'><DigestValue>{good}</DigestValue></Reference>" &
+            $"<Reference URI=''><DigestValue>{good}</DigestValue></Reference>" &
+            $"<Reference URI='#data'><DigestValue>{good}</DigestValue></Reference>" &
+            "</SignedInfo></Signature></媒體封裝檔>")
+        checked = New XMLFile(envelope)
+        Assert.Equal(0, checked.xMLFile驗證結果 And XMLFile驗證結果.外部檔案遺失)
+        Assert.Empty(checked.遺失外部檔案集合)
 
         File.WriteAllText(envelope, "<other />")
         Assert.Equal(XMLFile驗證結果.不是封裝檔, New XMLFile(envelope).xMLFile驗證結果)

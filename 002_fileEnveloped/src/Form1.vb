@@ -1070,6 +1070,8 @@ Public Class Form1
         Catch ex As Exception
             log.WriteLog(ex.Message)
             Return False
+        Finally
+            XReader.Close()
         End Try
 
     End Function

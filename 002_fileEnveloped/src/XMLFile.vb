@@ -99,9 +99,9 @@ Public Class XMLFile
 
             Next
 
-            ' Only references with a URI are external files. checkSignature still walks every
-            ' Reference.
-            _ReferenceNods = _origXmlDocument.SelectNodes("//Reference[@URI]")
+            ' Only references with a file URI are external files; an empty or "#" URI points into
+            ' this document. checkSignature still walks every Reference.
+            _ReferenceNods = _origXmlDocument.SelectNodes("//Reference[@URI != '' and not(starts-with(@URI, '#'))]")
 
             ' Without a stream provider neither check runs, and the result stays as set so
             ' far.
@@ -154,6 +154,7 @@ Public Class XMLFile
                     Else
                         hashDigestStr = Convert.ToBase64String(sha1CSP.ComputeHash(s))
                     End If
+                    s.Close()
                     ' A missing DigestValue is listed but sets no flag.
                     If dv Is Nothing Then
                         _雜湊錯誤外部檔案集合.Add(Path.GetFileName(FilePath) & "缺少DigestValue節點")

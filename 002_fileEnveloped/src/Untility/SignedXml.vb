@@ -62,14 +62,17 @@ Public Class XmlSignatureNode
                     End If
                 Next
 
+                ' The hash follows SignedInfo's SignatureMethod: SHA-256 for RSA-SHA256, otherwise SHA-1.
+                Dim sm As XmlNode = _SignedInfo.SelectSingleNode("SignatureMethod/@Algorithm")
+                Dim signatureHash As HashAlgorithm = If(sm IsNot Nothing AndAlso sm.Value = My.Settings.S_Algorithm_256, _sha2, _sha1)
                 Dim origbig5 As Byte()
                 origbig5 = Convert.FromBase64String(sv)
-                _isValid = rsaa.VerifyData(c14n, _sha1, Convert.FromBase64String(sv)) AndAlso allrefValid
+                _isValid = rsaa.VerifyData(c14n, signatureHash, Convert.FromBase64String(sv)) AndAlso allrefValid
                 If _isValid = False Then
-                    _isValid = rsaa.VerifyData(c14n_NPW, _sha1, Convert.FromBase64String(sv)) AndAlso allrefValid
+                    _isValid = rsaa.VerifyData(c14n_NPW, signatureHash, Convert.FromBase64String(sv)) AndAlso allrefValid
                 End If
                 If _isValid = False Then
-                    _isValid = rsaa.VerifyData(c14n_NPW_ENC, _sha1, Convert.FromBase64String(sv)) AndAlso allrefValid
+                    _isValid = rsaa.VerifyData(c14n_NPW_ENC, signatureHash, Convert.FromBase64String(sv)) AndAlso allrefValid
                 End If
 
                 If _isValid Then
