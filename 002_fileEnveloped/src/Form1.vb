@@ -178,10 +178,11 @@ Public Class Form1
     Private Function checkEnvelope() As Boolean
         Dim strError As String = ""
 
-        ' Trim removes backslashes at both ends, so "D:\in\" and "D:\in" compare equal below.
-        txtCheckXMLPath.Text = txtCheckXMLPath.Text.Trim("\")
-        txtSaveCheckXMLPath.Text = txtSaveCheckXMLPath.Text.Trim("\")
-        txtLog.Text = txtLog.Text.Trim("\")
+        ' TrimEnd removes trailing backslashes, so "D:\in\" and "D:\in" compare equal below, and a
+        ' share path keeps its leading "\\".
+        txtCheckXMLPath.Text = txtCheckXMLPath.Text.TrimEnd("\"c)
+        txtSaveCheckXMLPath.Text = txtSaveCheckXMLPath.Text.TrimEnd("\"c)
+        txtLog.Text = txtLog.Text.TrimEnd("\"c)
         If txtCheckXMLPath.Text = "" Then
             strError = strError + "「待封裝檔案路徑」不可為空白" + vbLf
         End If
@@ -240,7 +241,7 @@ Public Class Form1
         Next
         Dim fileList() As FileInfo = p.GetFiles(strResearch)
         For i As Integer = 0 To fileList.Length - 1
-            Dim strFileName As String = ""
+            Dim strFileName As String = fileList(i).FullName
 
             ' DoEvents lets the stop buttons set _break during the scan.
             System.Windows.Forms.Application.DoEvents()
@@ -818,15 +819,15 @@ Public Class Form1
 
     Private Function checkEnvelopeCopyFile() As Boolean
         Dim strError As String = ""
-        envelopeCopyFilePath = txtEnvelopeCopyFilePath.Text.Trim("\")
+        envelopeCopyFilePath = txtEnvelopeCopyFilePath.Text.TrimEnd("\"c)
         ' A trailing "\" is appended to each path, so an empty box becomes "\", which is what the
         ' blank checks below compare against; the equality checks likewise ignore a trailing
         ' backslash.
         envelopeCopyFilePath += "\"
-        envelopeCopyFileLogPath = txtEnvelopeCopyFileLog.Text.Trim("\")
+        envelopeCopyFileLogPath = txtEnvelopeCopyFileLog.Text.TrimEnd("\"c)
         envelopeCopyFileLogPath += "\"
         strVolumeSize = txtVolumeSize.Text
-        envelopOutputPath = txtEnvelopOutputPath.Text.Trim("\")
+        envelopOutputPath = txtEnvelopOutputPath.Text.TrimEnd("\"c)
         envelopOutputPath += "\"
         If envelopeCopyFilePath = "\" Then
             strError = strError + "「待封裝檔案路徑」不可為空白" + vbLf
@@ -1078,8 +1079,8 @@ Public Class Form1
     Private Function checkCopyFileBefore() As Boolean
         Dim strError As String = ""
 
-        checkCopyFilePath = txtCheckCopyFilePath.Text.Trim("\")
-        checkCopyFileLogPath = txtCheckCopyFileLogPath.Text.Trim("\")
+        checkCopyFilePath = txtCheckCopyFilePath.Text.TrimEnd("\"c)
+        checkCopyFileLogPath = txtCheckCopyFileLogPath.Text.TrimEnd("\"c)
 
         If (checkCopyFilePath = "") Then
             strError = strError + "「待檢測檔案路徑」不可為空白" + vbLf

@@ -92,6 +92,7 @@ Public Class Utility
     Public Function getFileNameNoExtension(fileName As String) As String
         Dim nLeft As Integer = fileName.LastIndexOf("\") + 1
         Dim nRight As Integer = fileName.LastIndexOf(".")
+        If nRight < nLeft Then nRight = fileName.Length
         Dim rtn As String
         rtn = fileName.Substring(nLeft, nRight - nLeft)
         Return rtn
@@ -157,7 +158,7 @@ Public Class Utility
         If argTime = 1 Then
             strTime = dtDt.Hour.ToString().PadLeft(2, "0"c) & dtDt.Minute.ToString().PadLeft(2, "0"c) & dtDt.Second.ToString().PadLeft(2, "0"c)
         ElseIf argTime = 2 Then
-            strTime = dtDt.Hour.ToString().PadLeft(2, "0"c) & dtDt.Minute.ToString().PadLeft(2, "0"c) & dtDt.Second.ToString().PadLeft(2, "0"c) & dtDt.Millisecond.ToString().PadLeft(2, "0"c)
+            strTime = dtDt.Hour.ToString().PadLeft(2, "0"c) & dtDt.Minute.ToString().PadLeft(2, "0"c) & dtDt.Second.ToString().PadLeft(2, "0"c) & dtDt.Millisecond.ToString().PadLeft(3, "0"c)
         End If
 
         Return strYear & dtDt.Month.ToString().PadLeft(2, "0"c) & dtDt.Day.ToString().PadLeft(2, "0"c) & strTime
