@@ -21,8 +21,8 @@ Public Class DataAccessTests
     <Fact>
     Sub CommonDbInsertsSelectsUpdatesAndDeletes()
         Assert.True(CommonDB.ObjectInsert("id=1,name='a.txt'", "files"))
-        Assert.True(CommonDB.ObjectInsert("id=2,name='b.txt'", "files"))
-        Assert.Equal({"1|a.txt", "2|b.txt"}, Rows(CommonDB.Select("id, name", "", "files order by id")))
+        Assert.True(CommonDB.ObjectInsert("id=2,name='b,c=d.txt'", "files"))
+        Assert.Equal({"1|a.txt", "2|b,c=d.txt"}, Rows(CommonDB.Select("id, name", "", "files order by id")))
         Assert.True(CommonDB.ObjectUpdate("name='c.txt'", "id = 2", "files"))
         Assert.True(CommonDB.ObjectDelete("id = 1", "files"))
         Assert.Equal({"2|c.txt"}, Rows(CommonDB.ExecuteSelectQuery("select id, name from files")))
@@ -45,6 +45,11 @@ Public Class DataAccessTests
         both(1).Queries = {"insert into results values (1, 'duplicate')"}
         Assert.False(MultiDBTransaction.Execute(both))
         Assert.Equal({"1|a.txt"}, Rows(CommonDB.ExecuteSelectQuery("select id, name from files")))
+
+        both(0).Queries = {"select 1"}
+        both(1).連結字串 = "Driver={PostgreSQL Unicode};Server=localhost;Port=1;"
+        Assert.ThrowsAny(Of Exception)(Function() MultiDBTransaction.Execute(both))
+        Assert.Equal({"0"}, Rows(CommonDB.ExecuteSelectQuery("select count(*) from pg_stat_activity where state = 'idle in transaction'")))
     End Sub
 
     <Fact>
@@ -54,6 +59,7 @@ Public Class DataAccessTests
         Assert.Equal({"1|a.txt"}, Rows(CommonDB.ExecuteSelectQuery("select id, name from files")))
 
         Dim failed = CommonDB.ExecuteSelectQuery("select * from no_such_table")
+        Assert.Equal("ErrorTable", failed.TableName)
         Assert.Equal({"Message", "Native", "Source", "SQL"}, failed.Columns.Cast(Of DataColumn).Select(Function(c) c.ColumnName))
         Assert.Contains("no_such_table", CStr(failed.Rows(0)("Message")))
 

@@ -67,10 +67,11 @@ Public Class CommonDB
         ds = ""
         vs = ""
         Dim strs() As String
-        strs = DataMemberNameValue.Split(","c)
+        ' Pairs split at commas outside quoted values, and each pair at its first "=".
+        strs = Text.RegularExpressions.Regex.Split(DataMemberNameValue, ",(?=(?:[^']*'[^']*')*[^']*$)")
         For Each s As String In strs
-            ds += s.Split("="c).GetValue(0).ToString + ","
-            vs += s.Split("="c).GetValue(1).ToString + ","
+            ds += s.Split({"="c}, 2).GetValue(0).ToString + ","
+            vs += s.Split({"="c}, 2).GetValue(1).ToString + ","
         Next
         ds = ds.Substring(0, ds.Length - 1)
         vs = vs.Substring(0, vs.Length - 1)

@@ -17,7 +17,16 @@ Public Class MultiDBTransaction
     Public Shared Function Execute(MDBS() As MultiDBSetting) As Boolean
         Dim Trans As New ArrayList
         For i As Integer = 0 To MDBS.Length - 1
-            Dim myConnection As BaseDBTransaction = IniDBTransaction(MDBS(i).連結字串, MDBS(i).連結方式)
+            Dim myConnection As BaseDBTransaction
+            Try
+                myConnection = IniDBTransaction(MDBS(i).連結字串, MDBS(i).連結方式)
+            Catch
+                '連結失敗時取消先前資料庫所做的動作
+                For RollbackCount As Integer = i - 1 To 0 Step -1
+                    CType(Trans.Item(RollbackCount), BaseDBTransaction).Rollback()
+                Next
+                Throw
+            End Try
             If myConnection.ExecuteQueries(MDBS(i).Queries) Then
                 Trans.Add(myConnection)
             Else

@@ -13,7 +13,7 @@ Public Class OLEDBAccess
             Return MyDataSet.Tables("datas")
         Catch ex As OleDb.OleDbException
             Dim table As New DataTable
-
+            table.TableName = "ErrorTable"
             table.Columns.Add("Message", GetType(String))
             table.Columns.Add("Native", GetType(Integer))
             table.Columns.Add("Source", GetType(String))

@@ -38,7 +38,6 @@ Public Class SQLDBAccess
             Throw New Exception(ex.ToString)
         Finally
             myConnection.Close()
-            myConnection.Dispose()
         End Try
     End Function
     Public Overrides Function multiInsert(SQLStrings() As String) As Boolean
