@@ -576,7 +576,7 @@ Public Class Form1
 
         panelMessage.Visible = False
     End Sub
-    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles bnRunEnvelopeCopyFile.Click
+    Private Sub bnRunEnvelopeCopyFile_Click(sender As Object, e As EventArgs) Handles bnRunEnvelopeCopyFile.Click
         If rbSha1.Checked = True Then
             isSha1 = True
         Else
@@ -1111,7 +1111,7 @@ Public Class Form1
         _break = True
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles bnCheckCopyLogTxt.Click
+    Private Sub bnCheckCopyLogTxt_Click(sender As Object, e As EventArgs) Handles bnCheckCopyLogTxt.Click
         ' log is Nothing before any run and after a packaging-tab run, so only the last copy or
         ' verify log can be opened.
         If log Is Nothing OrElse log.LogFileName = "" OrElse Not File.Exists(log.LogFileName) Then
@@ -1345,7 +1345,7 @@ Public Class Form1
         End If
     End Function
 
-    Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles rbSha256.CheckedChanged
+    Private Sub rbSha256_CheckedChanged(sender As Object, e As EventArgs) Handles rbSha256.CheckedChanged
 
     End Sub
 End Class
