@@ -75,7 +75,7 @@ Public Class PackagingTests
 
     ''' <summary>Runs the copy tab on source and returns each volume folder of the run with its envelope's URIs.</summary>
     Shared Function RunCopyTab(form As Form, source As String, output As String, logs As String, size As String) As List(Of String)
-        Find(Of TabControl)(form, "TabContorl1").SelectedIndex = 1
+        Find(Of TabControl)(form, "TabControl1").SelectedIndex = 1
         Find(Of TextBox)(form, "txtEnvelopeCopyFilePath").Text = source
         Find(Of TextBox)(form, "txtEnvelopOutputPath").Text = output
         Find(Of TextBox)(form, "txtEnvelopeCopyFileLog").Text = logs

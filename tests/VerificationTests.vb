@@ -3,7 +3,7 @@ Imports fileEnveloped.Untility
 
 Public Class VerificationTests
     Shared Function RunVerifyTab(form As Form, folder As String, logs As String) As List(Of String)
-        Find(Of TabControl)(form, "TabContorl1").SelectedIndex = 2
+        Find(Of TabControl)(form, "TabControl1").SelectedIndex = 2
         Find(Of TextBox)(form, "txtCheckCopyFilePath").Text = folder
         Find(Of TextBox)(form, "txtCheckCopyFileLogPath").Text = logs
         Return Click(form, "bnStartCheckCopyFile")
@@ -22,7 +22,7 @@ Public Class VerificationTests
         File.WriteAllText(Path.Combine(source, "sub", "b.txt"), "second file")
         RunSta(Sub()
                    Using form = OpenMainWindow()
-                       Find(Of TabControl)(form, "TabContorl1").SelectedIndex = 2
+                       Find(Of TabControl)(form, "TabControl1").SelectedIndex = 2
                        Assert.Equal({"目前無紀錄檔可檢視，請先執行封裝再檢視紀錄檔"}, Click(form, "bnCheckCopyLogTxt"))
                        PackagingTests.RunCopyTab(form, source, output, logs, "1")
                        Dim volume = Directory.GetDirectories(Path.Combine(output, "001")).Single()

@@ -35,7 +35,7 @@ Partial Class Form1
         Me.produceXML = New System.Windows.Forms.Button()
         Me.oFolderBrowser = New System.Windows.Forms.FolderBrowserDialog()
         Me.sFolderBrowser = New System.Windows.Forms.FolderBrowserDialog()
-        Me.TabContorl1 = New System.Windows.Forms.TabControl()
+        Me.TabControl1 = New System.Windows.Forms.TabControl()
         Me.TabPage1 = New System.Windows.Forms.TabPage()
         Me.PictureBox12 = New System.Windows.Forms.PictureBox()
         Me.Label11 = New System.Windows.Forms.Label()
@@ -134,7 +134,7 @@ Partial Class Form1
         Me.GroupBox1 = New System.Windows.Forms.GroupBox()
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.PictureBox23, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.TabContorl1.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
         Me.TabPage1.SuspendLayout()
         CType(Me.PictureBox12, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.GroupBoxEnve.SuspendLayout()
@@ -251,16 +251,16 @@ Partial Class Form1
         Me.produceXML.Text = "開始封裝"
         Me.produceXML.UseVisualStyleBackColor = True
         '
-        'TabContorl1
+        'TabControl1
         '
-        Me.TabContorl1.Controls.Add(Me.TabPage1)
-        Me.TabContorl1.Controls.Add(Me.TabPage3)
-        Me.TabContorl1.Controls.Add(Me.TabPage4)
-        Me.TabContorl1.Location = New System.Drawing.Point(12, 23)
-        Me.TabContorl1.Name = "TabContorl1"
-        Me.TabContorl1.SelectedIndex = 0
-        Me.TabContorl1.Size = New System.Drawing.Size(600, 422)
-        Me.TabContorl1.TabIndex = 42
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Controls.Add(Me.TabPage3)
+        Me.TabControl1.Controls.Add(Me.TabPage4)
+        Me.TabControl1.Location = New System.Drawing.Point(12, 23)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(600, 422)
+        Me.TabControl1.TabIndex = 42
         '
         'TabPage1
         '
@@ -1270,13 +1270,13 @@ Partial Class Form1
         Me.Controls.Add(Me.GroupBox1)
         Me.Controls.Add(Me.panelMessage)
         Me.Controls.Add(Me.labErrorMsg)
-        Me.Controls.Add(Me.TabContorl1)
+        Me.Controls.Add(Me.TabControl1)
         Me.Controls.Add(Me.Panel1)
         Me.Name = "Form1"
         Me.Text = "媒體封裝及驗證工具"
         CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.PictureBox23, System.ComponentModel.ISupportInitialize).EndInit()
-        Me.TabContorl1.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
         Me.TabPage1.ResumeLayout(False)
         Me.TabPage1.PerformLayout()
         CType(Me.PictureBox12, System.ComponentModel.ISupportInitialize).EndInit()
@@ -1319,7 +1319,7 @@ Partial Class Form1
     Friend WithEvents produceXML As Button
     Friend WithEvents oFolderBrowser As FolderBrowserDialog
     Friend WithEvents sFolderBrowser As FolderBrowserDialog
-    Friend WithEvents TabContorl1 As TabControl
+    Friend WithEvents TabControl1 As TabControl
     Friend WithEvents TabPage1 As TabPage
     Friend WithEvents Label1 As Label
     Friend WithEvents btnLog As Button

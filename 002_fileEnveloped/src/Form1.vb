@@ -541,7 +541,7 @@ Public Class Form1
         If My.Application.CommandLineArgs.Count > 0 Then
             ' The tab is switched before the paths are filled, because selecting tab 1 clears its
             ' fields while its start button is enabled.
-            Me.TabContorl1.SelectedIndex = 1
+            Me.TabControl1.SelectedIndex = 1
             Me.txtCheckXMLPath.Text = My.Application.CommandLineArgs.Item(0)
             Me.txtEnvelopeCopyFilePath.Text = My.Application.CommandLineArgs.Item(0)
         End If
@@ -597,7 +597,7 @@ Public Class Form1
             Dim volumeTmpByteSize As Long = 0
             Dim fileByteSize As Long = 0
             Dim volumeSerNo As Integer = 1
-            Dim OuputFilePath As String = ""
+            Dim OutputFilePath As String = ""
 
             Dim utiler As New Utility
             Dim strLogFileDate As String = utiler.GetSysDateTime(0, 0)
@@ -617,9 +617,9 @@ Public Class Form1
             log.WriteLog("建立本次封裝資料夾，路徑為：" & envelopOutputPath)
             ' The volume folder name is the run's date string followed by a three-digit volume
             ' number, e.g. the date plus "001" for the first volume.
-            OuputFilePath = envelopOutputPath + "\" + strLogFileDate + volumeSerNo.ToString.PadLeft(3, "0")
-            Directory.CreateDirectory(OuputFilePath)
-            log.WriteLog("建立第" & volumeSerNo.ToString & "個Volume，路徑為：" & OuputFilePath)
+            OutputFilePath = envelopOutputPath + "\" + strLogFileDate + volumeSerNo.ToString.PadLeft(3, "0")
+            Directory.CreateDirectory(OutputFilePath)
+            log.WriteLog("建立第" & volumeSerNo.ToString & "個Volume，路徑為：" & OutputFilePath)
 
             u_arrElecEnve.Clear()
             Dim searchExtension As String = "*.*"
@@ -640,7 +640,7 @@ Public Class Form1
             AddHandler labelMessage1.LostFocus, AddressOf labelMessage_LostFocus
 
             Dim arrElecEnve As New ArrayList
-            Dim arrElecOuputEnve As New ArrayList
+            Dim arrElecOutputEnve As New ArrayList
             Dim chk As Boolean = True
             For i = 0 To u_arrElecEnve.Count - 1
                 System.Windows.Forms.Application.DoEvents()
@@ -653,14 +653,14 @@ Public Class Form1
                 ' then exceeds it. Only copied file bytes count; the envelope's own size is not
                 ' included.
                 If volumeTmpByteSize + fileByteSize > volumeByteSize Then
-                    log.WriteLog("建立媒體封裝檔：" & OuputFilePath + "\媒體封裝檔.xml")
+                    log.WriteLog("建立媒體封裝檔：" & OutputFilePath + "\媒體封裝檔.xml")
                     log.WriteLog("開始計算檔案的雜湊值")
                     ' Paths are made relative to the volume folder, so each envelope describes its
                     ' volume on its own.
-                    chk = CreateMediaEnve2(OuputFilePath + "\媒體封裝檔.xml", arrElecEnve, OuputFilePath + "\", pBarEnveCopyFile, "2")
+                    chk = CreateMediaEnve2(OutputFilePath + "\媒體封裝檔.xml", arrElecEnve, OutputFilePath + "\", pBarEnveCopyFile, "2")
                     If chk = False Then
-                        If File.Exists(OuputFilePath + "\媒體封裝檔.xml") Then
-                            File.Delete(OuputFilePath + "\媒體封裝檔.xml")
+                        If File.Exists(OutputFilePath + "\媒體封裝檔.xml") Then
+                            File.Delete(OutputFilePath + "\媒體封裝檔.xml")
                         End If
                         Exit For
                     End If
@@ -670,9 +670,9 @@ Public Class Form1
                     log.WriteLog("已完成媒體封裝檔")
 
                     volumeSerNo = volumeSerNo + 1
-                    OuputFilePath = envelopOutputPath + "\" + strLogFileDate + volumeSerNo.ToString.PadLeft(3, "0")
-                    Directory.CreateDirectory(OuputFilePath)
-                    log.WriteLog("建立第" & volumeSerNo.ToString & "個Volume，路徑為：" & OuputFilePath)
+                    OutputFilePath = envelopOutputPath + "\" + strLogFileDate + volumeSerNo.ToString.PadLeft(3, "0")
+                    Directory.CreateDirectory(OutputFilePath)
+                    log.WriteLog("建立第" & volumeSerNo.ToString & "個Volume，路徑為：" & OutputFilePath)
                     volumeTmpByteSize = 0
                     arrElecEnve.Clear()
                     Dim destfileName As String = ""
@@ -680,9 +680,9 @@ Public Class Form1
                     ' renamed; Replace changes every ".warc" in the name, so "a.warc" becomes
                     ' "a.ver1.warc".
                     If My.Application.CommandLineArgs.Count > 0 Then
-                        destfileName = OuputFilePath + "\" + fioInfo.Name.Replace(".warc", ".ver1.warc")
+                        destfileName = OutputFilePath + "\" + fioInfo.Name.Replace(".warc", ".ver1.warc")
                     Else
-                        destfileName = OuputFilePath + "\" + fioInfo.Name
+                        destfileName = OutputFilePath + "\" + fioInfo.Name
                     End If
                     ' copyFile returns "" on failure; such a file is neither counted toward the
                     ' volume size nor listed, and shows up only in the copy-failure count (total
@@ -691,7 +691,7 @@ Public Class Form1
                     If fileNewfullName <> "" Then
                         arrElecEnve.Add(fileNewfullName)
                         volumeTmpByteSize = volumeTmpByteSize + fileByteSize
-                        arrElecOuputEnve.Add(u_arrElecEnve.Item(i))
+                        arrElecOutputEnve.Add(u_arrElecEnve.Item(i))
                     End If
 
                     ' Stopping here leaves files already copied into the new volume without an
@@ -703,15 +703,15 @@ Public Class Form1
                 Else
                     Dim destfileName As String = ""
                     If My.Application.CommandLineArgs.Count > 0 Then
-                        destfileName = OuputFilePath + "\" + fioInfo.Name.Replace(".warc", ".ver1.warc")
+                        destfileName = OutputFilePath + "\" + fioInfo.Name.Replace(".warc", ".ver1.warc")
                     Else
-                        destfileName = OuputFilePath + "\" + fioInfo.Name
+                        destfileName = OutputFilePath + "\" + fioInfo.Name
                     End If
                     Dim fileNewfullName As String = copyFile(u_arrElecEnve.Item(i), destfileName)
                     If fileNewfullName <> "" Then
                         arrElecEnve.Add(fileNewfullName)
                         volumeTmpByteSize = volumeTmpByteSize + fileByteSize
-                        arrElecOuputEnve.Add(u_arrElecEnve.Item(i))
+                        arrElecOutputEnve.Add(u_arrElecEnve.Item(i))
                     End If
                 End If
                 pBarEnveCopyFile.PerformStep()
@@ -729,28 +729,28 @@ Public Class Form1
                         ResetEnvelopeCopyFile()
                         Exit Sub
                     End If
-                    log.WriteLog("建立媒體封裝檔：" & OuputFilePath + "\媒體封裝檔.xml")
-                    chk = CreateMediaEnve2(OuputFilePath + "\媒體封裝檔.xml", arrElecEnve, OuputFilePath + "\", pBarEnveCopyFile, "2")
+                    log.WriteLog("建立媒體封裝檔：" & OutputFilePath + "\媒體封裝檔.xml")
+                    chk = CreateMediaEnve2(OutputFilePath + "\媒體封裝檔.xml", arrElecEnve, OutputFilePath + "\", pBarEnveCopyFile, "2")
                     If chk = True Then
                         log.WriteLog("檔案總數：" + arrElecEnve.Count.ToString())
                         log.WriteLog("結束計算檔案的雜湊值")
 
                         log.WriteLog("已完成媒體封裝檔")
                     Else
-                        If File.Exists(OuputFilePath + "\媒體封裝檔.xml") Then
-                            File.Delete(OuputFilePath + "\媒體封裝檔.xml")
+                        If File.Exists(OutputFilePath + "\媒體封裝檔.xml") Then
+                            File.Delete(OutputFilePath + "\媒體封裝檔.xml")
                         End If
                     End If
                 End If
 
             End If
             LblEnvelopeFileCount.Text = u_arrElecEnve.Count.ToString
-            LblEnvelopeCopyFileCount.Text = arrElecOuputEnve.Count.ToString
-            LblEnvelopeCopyFailFileCount.Text = u_arrElecEnve.Count - arrElecOuputEnve.Count
+            LblEnvelopeCopyFileCount.Text = arrElecOutputEnve.Count.ToString
+            LblEnvelopeCopyFailFileCount.Text = u_arrElecEnve.Count - arrElecOutputEnve.Count
             If chk = True Then
                 ' failNumber is at most 1 here, since envelope creation stops on the first failed
                 ' hash.
-                LblEnvelopeFilePassCount.Text = (arrElecOuputEnve.Count - failNumber).ToString
+                LblEnvelopeFilePassCount.Text = (arrElecOutputEnve.Count - failNumber).ToString
                 LblEnvelopeFilenPassCount.Text = failNumber.ToString
                 MessageBox.Show("封裝完成")
             Else
@@ -928,7 +928,7 @@ Public Class Form1
             Dim utiler As New Utility
 
             Dim intMediaXmlFileCount As Integer = 0
-            Dim intCheckSignFaildCount As Integer = 0
+            Dim intCheckSignFailedCount As Integer = 0
             Dim intCheckFileCount As Integer = 0
             Dim intCheckXMLFileFailedCount As Integer = 0
             Dim intXMLFileCount As Integer = 0
@@ -968,7 +968,7 @@ Public Class Form1
                 ' Per-envelope counters restart here; intCheckXMLFileFailedCount keeps the total
                 ' across envelopes.
                 intMediaXmlFileCount = 0
-                intCheckSignFaildCount = 0
+                intCheckSignFailedCount = 0
                 ' xMLFile驗證結果 is tested as bit flags, and the order matters. 不是封裝檔 and 不合法的XML are
                 ' reported alone; per-entry failures are counted only when the 無錯誤 bit is clear
                 ' and 簽章錯誤 is set.
@@ -1121,11 +1121,11 @@ Public Class Form1
         End If
     End Sub
 
-    Private Sub TabContorl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabContorl1.SelectedIndexChanged
+    Private Sub TabControl1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles TabControl1.SelectedIndexChanged
 
         ' Each tab's fields are cleared on entry only when its start button is enabled, so a
         ' running job's inputs and counts stay visible.
-        If TabContorl1.SelectedIndex = 0 Then
+        If TabControl1.SelectedIndex = 0 Then
             If produceXML.Enabled Then
                 txtCheckXMLPath.Text = ""
                 txtSaveCheckXMLPath.Text = ""
@@ -1136,7 +1136,7 @@ Public Class Form1
                 pBarEnve.Value = pBarEnve.Minimum
             End If
 
-        ElseIf TabContorl1.SelectedIndex = 1 Then
+        ElseIf TabControl1.SelectedIndex = 1 Then
             If bnRunEnvelopeCopyFile.Enabled Then
                 txtEnvelopeCopyFilePath.Text = ""
                 txtEnvelopOutputPath.Text = ""
@@ -1149,7 +1149,7 @@ Public Class Form1
                 LblEnvelopeFilenPassCount.Text = ""
                 pBarEnveCopyFile.Value = pBarEnveCopyFile.Minimum
             End If
-        ElseIf TabContorl1.SelectedIndex = 2 Then
+        ElseIf TabControl1.SelectedIndex = 2 Then
             If bnStartCheckCopyFile.Enabled Then
                 txtCheckCopyFilePath.Text = ""
                 txtCheckCopyFileLogPath.Text = ""

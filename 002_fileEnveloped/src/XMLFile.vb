@@ -13,7 +13,7 @@ Public Class XMLFile
     Private Shared sha1CSP As New SHA1CryptoServiceProvider
     Private Shared sha256CSP As New SHA256CryptoServiceProvider
 
-    Private _ReferenceNods As XmlNodeList
+    Private _ReferenceNodes As XmlNodeList
     Public Shared mediaEnveFiles As Hashtable
     Private _fileName As String = ""
     Private _sp As BaseStreamProvider
@@ -101,7 +101,7 @@ Public Class XMLFile
 
             ' Only references with a file URI are external files; an empty or "#" URI points into
             ' this document. checkSignature still walks every Reference.
-            _ReferenceNods = _origXmlDocument.SelectNodes("//Reference[@URI != '' and not(starts-with(@URI, '#'))]")
+            _ReferenceNodes = _origXmlDocument.SelectNodes("//Reference[@URI != '' and not(starts-with(@URI, '#'))]")
 
             ' Without a stream provider neither check runs, and the result stays as set so
             ' far.
@@ -131,7 +131,7 @@ Public Class XMLFile
 
     Public Sub checkExternalFiles()
 
-        For Each n As XmlNode In _ReferenceNods
+        For Each n As XmlNode In _ReferenceNodes
             Dim baseDir As String = Path.GetDirectoryName(New Uri(xmlDocument.BaseURI).LocalPath)
             Dim FilePath As String = baseDir & Path.AltDirectorySeparatorChar & n.Attributes("URI").Value
             ' URIs that resolve outside the package folder, such as "../x", are flagged and

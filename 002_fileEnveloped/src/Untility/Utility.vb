@@ -99,7 +99,7 @@ Public Class Utility
     End Function
 
 
-    Public Function getFileFloder(fileName As String) As String
+    Public Function getFileFolder(fileName As String) As String
         Dim nLeft As Integer = fileName.LastIndexOf("\") + 1
         Dim nRight As Integer = fileName.LastIndexOf("\")
         Dim rtn As String
