@@ -123,11 +123,11 @@ Public Class Form1
             log.WriteLog("建立媒體封裝檔：" + saveMediaXML)
 
             log.WriteLog("開始計算檔案的雜湊值")
-            Dim best As Boolean = CreateMediaEnve2(saveMediaXML, u_arrElecEnve, txtCheckXMLPath.Text + "\", pBarEnve, "1")
+            Dim isCreated As Boolean = CreateMediaEnve2(saveMediaXML, u_arrElecEnve, txtCheckXMLPath.Text + "\", pBarEnve, "1")
             log.WriteLog("結束計算檔案的雜湊值")
 
             LblFileCount.Text = u_arrElecEnve.Count.ToString
-            If best = False Then
+            If isCreated = False Then
                 If File.Exists(saveMediaXML) Then
                     Try
                         File.Delete(saveMediaXML)

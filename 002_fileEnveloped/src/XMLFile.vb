@@ -63,15 +63,15 @@ Public Class XMLFile
                 Dim signDate As String
 
                 Try
-                    Dim hasSigningTimeNode As Boolean = False
+                    Dim noSigningTimeNode As Boolean = False
                     Try
                         ' Takes 簽章時間 or 加簽時間 from four levels above the certificate. If the
                         ' lookup throws, the 產生時間 attribute one level higher is used instead.
                         signDate = cs(i).ParentNode.ParentNode.ParentNode.ParentNode.SelectSingleNode("Object/異動資訊/簽章時間 | 加簽時間").InnerText
                     Catch ex As Exception
-                        hasSigningTimeNode = True
+                        noSigningTimeNode = True
                     End Try
-                    If hasSigningTimeNode = True Then
+                    If noSigningTimeNode = True Then
                         signDate = cs(i).ParentNode.ParentNode.ParentNode.ParentNode.ParentNode.Attributes("產生時間").Value
                     End If
 

@@ -122,9 +122,9 @@ Public Class XmlSignatureNode
         End Using
 
         Dim c14n As Byte()
-        Using toh As Stream = transform.GetOutput()
-            ReDim c14n(toh.Length - 1)
-            toh.Read(c14n, 0, toh.Length)
+        Using output As Stream = transform.GetOutput()
+            ReDim c14n(output.Length - 1)
+            output.Read(c14n, 0, output.Length)
         End Using
 
         Return c14n
@@ -144,9 +144,9 @@ Public Class XmlSignatureNode
         End Using
 
         Dim c14n As Byte()
-        Using toh As Stream = transform.GetOutput()
-            ReDim c14n(toh.Length - 1)
-            toh.Read(c14n, 0, toh.Length)
+        Using output As Stream = transform.GetOutput()
+            ReDim c14n(output.Length - 1)
+            output.Read(c14n, 0, output.Length)
         End Using
 
         Return c14n
@@ -176,9 +176,9 @@ Public Class XmlSignatureNode
 
         Dim before As Byte()
 
-        Using toh As Stream = transform.GetOutput()
-            ReDim before(toh.Length - 1)
-            toh.Read(before, 0, toh.Length)
+        Using output As Stream = transform.GetOutput()
+            ReDim before(output.Length - 1)
+            output.Read(before, 0, output.Length)
         End Using
 
         If encoding = "UNICODE" OrElse encoding = "BIG5" OrElse encoding = "CNS11643" Then

@@ -114,12 +114,12 @@ Public Class XmlSignatureReference
 
         Dim bs As Byte() = Encoding.UTF8.GetBytes(xn.OuterXml)
         'load Xml segment, and transform 
-        Dim signedXml As XmlDsigC14NTransform = New XmlDsigC14NTransform()
+        Dim transform As XmlDsigC14NTransform = New XmlDsigC14NTransform()
         Dim buffer As Byte()
         Using mstream As MemoryStream = New MemoryStream(bs)
-            signedXml.LoadInput(mstream)
+            transform.LoadInput(mstream)
         End Using
-        Using stream As Stream = CType(signedXml.GetOutput, Stream)
+        Using stream As Stream = CType(transform.GetOutput, Stream)
             ' New Byte(-1) is empty, so an empty output gives a zero-length array.
             buffer = New Byte(CInt(stream.Length - 1)) {}
             stream.Read(buffer, 0, CInt(stream.Length))
@@ -137,12 +137,12 @@ Public Class XmlSignatureReference
         xd.LoadXml(xn.OuterXml)
         Dim bs As Byte() = Encoding.UTF8.GetBytes(xd.OuterXml)
         'load Xml segment, and transform 
-        Dim signedXml As XmlDsigC14NTransform = New XmlDsigC14NTransform()
+        Dim transform As XmlDsigC14NTransform = New XmlDsigC14NTransform()
         Dim buffer As Byte()
         Using mstream As MemoryStream = New MemoryStream(bs)
-            signedXml.LoadInput(mstream)
+            transform.LoadInput(mstream)
         End Using
-        Using stream As Stream = CType(signedXml.GetOutput, Stream)
+        Using stream As Stream = CType(transform.GetOutput, Stream)
             buffer = New Byte(CInt(stream.Length - 1)) {}
             stream.Read(buffer, 0, CInt(stream.Length))
         End Using
@@ -171,12 +171,12 @@ Public Class XmlSignatureReference
 
         Dim bs As Byte() = Encoding.UTF8.GetBytes(xd.OuterXml)
         'load Xml segment, and transform 
-        Dim signedXml As XmlDsigC14NTransform = New XmlDsigC14NTransform()
+        Dim transform As XmlDsigC14NTransform = New XmlDsigC14NTransform()
         Dim buffer As Byte()
         Using mstream As MemoryStream = New MemoryStream(bs)
-            signedXml.LoadInput(mstream)
+            transform.LoadInput(mstream)
         End Using
-        Using stream As Stream = CType(signedXml.GetOutput, Stream)
+        Using stream As Stream = CType(transform.GetOutput, Stream)
             buffer = New Byte(CInt(stream.Length - 1)) {}
             stream.Read(buffer, 0, CInt(stream.Length))
         End Using
@@ -234,8 +234,8 @@ Public Class Cert
     Private _ocspNeeded As Boolean = False
     Private _signTime As DateTime
 
-    Public Sub New(ByVal certType__1 As CertificateType, ByVal certContent As String)
-        _certType = certType__1
+    Public Sub New(ByVal certType As CertificateType, ByVal certContent As String)
+        _certType = certType
         _certContent = certContent
         ' A bad Base64 string or unreadable file is swallowed here, leaving X509Certificate
         ' Nothing.
