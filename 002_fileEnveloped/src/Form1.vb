@@ -5,7 +5,6 @@ Imports System.Xml.Schema
 Imports System.IO
 Imports System.Security.Cryptography.X509Certificates
 Imports System.Security.Cryptography
-Imports DateTime = System.DateTime
 Imports System.Text
 Public Class Form1
     Private Shared configurationAppSettings As New System.Configuration.AppSettingsReader
@@ -215,11 +214,10 @@ Public Class Form1
 
         If strError <> "" Then
             MessageBox.Show(strError.TrimEnd(vbLf))
-            ' 0 and 1 convert to False and True.
-            Return 0
+            Return False
         End If
 
-        Return 1
+        Return True
     End Function
     ''' <summary>
     ''' Walks subfolders first, then this folder's files. With "*.*" or "*.warc" it collects file
@@ -248,10 +246,9 @@ Public Class Form1
             If strResearch = "*.*" Or strResearch = "*.warc" Then
 
                 Try
-                    Dim strCheckFileName As String = fileList(i).FullName
-                    Dim checkFile As New FileInfo(strCheckFileName)
+                    Dim checkFile As New FileInfo(strFileName)
                     If checkFile.Extension <> ".db" Then
-                        u_arrElecEnve.Add(strCheckFileName)
+                        u_arrElecEnve.Add(strFileName)
                     End If
                 Catch ex As Exception
                     log.WriteLog(strFileName + "讀檔有問題")
@@ -645,8 +642,7 @@ Public Class Form1
             For i = 0 To u_arrElecEnve.Count - 1
                 System.Windows.Forms.Application.DoEvents()
                 Dim fioInfo As New FileInfo(u_arrElecEnve.Item(i))
-                Dim fioLength As Long = fioInfo.Length
-                fileByteSize = fioLength
+                fileByteSize = fioInfo.Length
                 ' The size check comes before copying: if this file would push the volume over the
                 ' limit, the current volume gets its envelope first and the file opens the next
                 ' volume. A file bigger than the limit still lands alone in a fresh volume, which
@@ -852,7 +848,7 @@ Public Class Form1
         ' A blank size defaults to 600 (MB) and is written back to the box.
         If (strVolumeSize = "") Then
             txtVolumeSize.Text = "600"
-            strVolumeSize = CStr(600)
+            strVolumeSize = "600"
         Else
             If Not myUtil.CheckNumber(strVolumeSize) Then
                 strError = strError + "「儲存媒體容量大小」必須輸入正整數" + vbLf
@@ -872,9 +868,9 @@ Public Class Form1
 
         If strError <> "" Then
             MessageBox.Show(strError.TrimEnd(vbLf))
-            Return 0
+            Return False
         End If
-        Return 1
+        Return True
     End Function
 
     Private Sub bnEnvelopeCopyFilePath_Click(sender As Object, e As EventArgs) Handles bnEnvelopeCopyFilePath.Click
@@ -1094,9 +1090,9 @@ Public Class Form1
 
         If strError <> "" Then
             MessageBox.Show(strError.TrimEnd(vbLf))
-            Return 0
+            Return False
         End If
-        Return 1
+        Return True
     End Function
     Private Sub ResetCheckCopyFile()
         bnCheckCopyFilePath.Enabled = True
@@ -1216,8 +1212,7 @@ Public Class Form1
 
                 ' The certificate goes into KeyInfo as Base64 of its raw DER bytes; u_strCardCert
                 ' changes only when a certificate was found.
-                Dim strCert As String = Convert.ToBase64String(c.RawData)
-                u_strCardCert = strCert
+                u_strCardCert = Convert.ToBase64String(c.RawData)
                 Return ""
 
             Catch e As Exception
@@ -1240,15 +1235,12 @@ Public Class Form1
                         X509SelectionFlag.SingleSelection)
                 Dim c As X509Certificate2 = Nothing
                 If selected.Count > 0 Then
-                    Dim j As X509Certificate2Enumerator = selected.GetEnumerator()
-                    j.MoveNext()
-                    c = j.Current
+                    c = selected(0)
                 End If
 
-                ' 正規寫法：有抓到憑證才更新 u_strCardCert
+                ' 有抓到憑證才更新 u_strCardCert
                 If Not c Is Nothing Then
-                    Dim strCert As String = Convert.ToBase64String(c.RawData)
-                    u_strCardCert = strCert
+                    u_strCardCert = Convert.ToBase64String(c.RawData)
                     card = c
                 Else
                     Return "未選擇軟體憑證"
@@ -1271,7 +1263,6 @@ Public Class Form1
         Dim argCanonicalizedXML As String = myUtil.GetCanonicalXML(argSignedInfo)
 
         Dim data As Byte() = System.Text.Encoding.UTF8.GetBytes(argCanonicalizedXML)
-        Dim signatureValue As String
 
         ' Smart-card mode signs with the certificate that CheckCardCer chose and wrote into
         ' u_strCardCert, taken again from the personal store. It always hashes with SHA-256 whatever
@@ -1309,13 +1300,8 @@ Public Class Form1
                     Return ""
                 End If
 
-                ' 現代化的實體卡簽章：不使用 XXXandKeyType，而是直接傳 HashAlgorithmName.SHA256
                 Debug.WriteLine("[LOG] GetSignatureValue: 準備以 .NET 4.8 現代化架構執行實體卡簽章")
-                Dim sign As Byte() = rsa.SignData(data, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1)
-
-                signatureValue = Convert.ToBase64String(sign)
-
-                Return signatureValue
+                Return Convert.ToBase64String(rsa.SignData(data, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1))
             Catch e As Exception
                 Debug.WriteLine("[LOG] GetSignatureValue 實體卡簽章例外發生: " & e.ToString())
                 Return ""
@@ -1336,8 +1322,7 @@ Public Class Form1
                     sign = rsa.SignData(data, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1)
                 End If
 
-                signatureValue = Convert.ToBase64String(sign)
-                Return signatureValue
+                Return Convert.ToBase64String(sign)
             Catch e As Exception
                 Debug.WriteLine("[LOG] GetSignatureValue 軟體憑證簽章例外發生: " & e.ToString())
                 Return ""

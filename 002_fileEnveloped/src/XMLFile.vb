@@ -122,7 +122,7 @@ Public Class XMLFile
             ' Every reference is kept in the collection, valid or not. Any invalid one sets
             ' 簽章錯誤.
             If objXmlSignatureReference.isValid = False Then
-                _xMLFile驗證結果 = _xMLFile驗證結果 Or fileEnveloped.Untility.XMLFile驗證結果.簽章錯誤
+                _xMLFile驗證結果 = _xMLFile驗證結果 Or XMLFile驗證結果.簽章錯誤
             End If
             _XmlSignatureReferenceCollection.Add(objXmlSignatureReference)
         Next
@@ -137,7 +137,7 @@ Public Class XMLFile
             ' URIs that resolve outside the package folder, such as "../x", are flagged and
             ' never opened.
             If Not IsInsideFolder(baseDir, FilePath) Then
-                _xMLFile驗證結果 = _xMLFile驗證結果 Or fileEnveloped.Untility.XMLFile驗證結果.外部檔案不符規定
+                _xMLFile驗證結果 = _xMLFile驗證結果 Or XMLFile驗證結果.外部檔案不符規定
                 Continue For
             End If
             If File.Exists(FilePath) Then
@@ -160,17 +160,17 @@ Public Class XMLFile
                         _雜湊錯誤外部檔案集合.Add(Path.GetFileName(FilePath) & "缺少DigestValue節點")
                     Else
                         If hashDigestStr <> dv.InnerText Then
-                            _xMLFile驗證結果 = _xMLFile驗證結果 Or fileEnveloped.Untility.XMLFile驗證結果.外部檔案雜湊值錯誤
+                            _xMLFile驗證結果 = _xMLFile驗證結果 Or XMLFile驗證結果.外部檔案雜湊值錯誤
                             _雜湊錯誤外部檔案集合.Add(Path.GetFileName(FilePath))
                         End If
                     End If
                 Else
                     ' A failed stream counts as a hash error and is listed with its full path.
-                    _xMLFile驗證結果 = _xMLFile驗證結果 Or fileEnveloped.Untility.XMLFile驗證結果.外部檔案雜湊值錯誤
+                    _xMLFile驗證結果 = _xMLFile驗證結果 Or XMLFile驗證結果.外部檔案雜湊值錯誤
                     _雜湊錯誤外部檔案集合.Add(String.Format("{0}取得資料流失敗", FilePath))
                 End If
             Else
-                _xMLFile驗證結果 = _xMLFile驗證結果 Or fileEnveloped.Untility.XMLFile驗證結果.外部檔案遺失
+                _xMLFile驗證結果 = _xMLFile驗證結果 Or XMLFile驗證結果.外部檔案遺失
                 _遺失外部檔案集合.Add(Path.GetFileName(FilePath))
             End If
         Next

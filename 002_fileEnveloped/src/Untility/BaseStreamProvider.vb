@@ -38,7 +38,7 @@ Public Class StreamProvider
             ms = StreamToMemory(stream)
 
             stream.Close()
-            Return CType(ms, Stream)
+            Return ms
 
         Catch ex As Exception
             ms.Close()
@@ -46,10 +46,6 @@ Public Class StreamProvider
             Return Nothing
         End Try
 
-    End Function
-    Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
     End Function
     Private Shared Function StreamToMemory(input As Stream) As MemoryStream
         Const bufferSize As Integer = 1024

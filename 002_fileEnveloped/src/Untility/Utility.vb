@@ -19,7 +19,7 @@ Public Class Utility
                 Dim hash_provider As New System.Security.Cryptography.SHA1CryptoServiceProvider
                 Dim fs_org As System.IO.FileStream = New System.IO.FileStream(argFilePath, System.IO.FileMode.Open, System.IO.FileAccess.Read, System.IO.FileShare.ReadWrite)
                 Dim hash_org() As Byte
-                hash_org = hash_provider.ComputeHash(CType(fs_org, Stream))
+                hash_org = hash_provider.ComputeHash(fs_org)
                 fs_org.Close()
                 Return Convert.ToBase64String(hash_org)
             Catch
@@ -93,18 +93,13 @@ Public Class Utility
         Dim nLeft As Integer = fileName.LastIndexOf("\") + 1
         Dim nRight As Integer = fileName.LastIndexOf(".")
         If nRight < nLeft Then nRight = fileName.Length
-        Dim rtn As String
-        rtn = fileName.Substring(nLeft, nRight - nLeft)
-        Return rtn
+        Return fileName.Substring(nLeft, nRight - nLeft)
     End Function
 
 
     Public Function getFileFolder(fileName As String) As String
-        Dim nLeft As Integer = fileName.LastIndexOf("\") + 1
         Dim nRight As Integer = fileName.LastIndexOf("\")
-        Dim rtn As String
-        rtn = fileName.Substring(0, nRight)
-        Return rtn
+        Return fileName.Substring(0, nRight)
     End Function
 
 

@@ -65,8 +65,6 @@ Public Class XmlSignatureNode
                 ' The hash follows SignedInfo's SignatureMethod: SHA-256 for RSA-SHA256, otherwise SHA-1.
                 Dim sm As XmlNode = _SignedInfo.SelectSingleNode("SignatureMethod/@Algorithm")
                 Dim signatureHash As HashAlgorithm = If(sm IsNot Nothing AndAlso sm.Value = My.Settings.S_Algorithm_256, _sha2, _sha1)
-                Dim origbig5 As Byte()
-                origbig5 = Convert.FromBase64String(sv)
                 _isValid = rsaa.VerifyData(c14n, signatureHash, Convert.FromBase64String(sv)) AndAlso allrefValid
                 If _isValid = False Then
                     _isValid = rsaa.VerifyData(c14n_NPW, signatureHash, Convert.FromBase64String(sv)) AndAlso allrefValid
